@@ -585,7 +585,8 @@ ErrFin:
                 End If
                 DR(8) = DrvSiyou.BolSnSer(Ppth)
                 Dim SPPtha As String
-                SPPtha = System.IO.Path.GetDirectoryName(Ppth)
+                ' Mono gives "/" for the separators it adds; the folder keeps the "\" it was typed with.
+                SPPtha = System.IO.Path.GetDirectoryName(Ppth).Replace("/", "\")
                 DR(9) = ClaDbSubs.Zansyu(SPPtha)
                 DtTbl.Rows.Add(DR)
                 IY = IY + 1
@@ -701,7 +702,7 @@ ErrFinx:
             Application.DoEvents()
             If ErSTP = True Then Exit Sub
             If CyudanSW Then Exit Sub
-            subFolders.Add(dir)
+            subFolders.Add(dir.Replace("\/", "\").Replace("/", "\"))
         Next
     End Sub
 #Region "Dispose"
