@@ -365,7 +365,7 @@ ErrFin:
                 DR(1) = Format(Spta, "###,###,###,##0")          'サイズ(Byte)
                 Lastmodify = System.IO.File.GetLastWriteTime(Ppth)
                 DR(2) = Lastmodify.ToString("G")                '更新日時分秒
-                DR(3) = System.IO.Path.GetDirectoryName(Ppth)
+                DR(3) = System.IO.Path.GetDirectoryName(Ppth).Replace("/", "\")
                 DR(4) = Spta
                 ' No and ID both take IY, the count of rows already added, so a skipped file
                 ' leaves no gap in the numbering.

@@ -87,10 +87,9 @@ Namespace Global.System.Data.OleDb
             End Set
         End Property
 
-        ' Positional "?" parameters, bound in the order they are added.
-        Public ReadOnly Property Parameters As SqliteParameterCollection
+        Public ReadOnly Property Parameters As OleDbParameterCollection
             Get
-                Return Cmd.Parameters
+                Return New OleDbParameterCollection(Cmd)
             End Get
         End Property
 
@@ -163,7 +162,7 @@ Namespace Global.System.Data.OleDb
                 Return cols
             End If
             Using c As New SqliteCommand("Select name From pragma_table_info(?)", cn)
-                c.Parameters.AddWithValue("?", If(d.Success, d.Groups(2).Value, source))
+                c.Parameters.Add(New SqliteParameter With {.Value = If(d.Success, d.Groups(2).Value, source)})
                 Using r As SqliteDataReader = c.ExecuteReader()
                     While r.Read()
                         cols.Add(r.GetString(0))
@@ -172,6 +171,21 @@ Namespace Global.System.Data.OleDb
             End Using
             Return cols
         End Function
+    End Class
+
+    ''' <summary>
+    ''' Jet's "?" parameters are positional: each is bound in the order it is added, whatever its name.
+    ''' </summary>
+    Public Class OleDbParameterCollection
+        Private Cmd As SqliteCommand
+
+        Friend Sub New(ByVal command As SqliteCommand)
+            Cmd = command
+        End Sub
+
+        Public Sub AddWithValue(ByVal parameterName As String, ByVal value As Object)
+            Cmd.Parameters.Add(New SqliteParameter With {.Value = value})
+        End Sub
     End Class
 
     Public Class OleDbDataReader
@@ -221,7 +235,7 @@ Namespace Global.JRO
             Using cn As New System.Data.OleDb.OleDbConnection(SourceConnection)
                 cn.Open()
                 Using c As New SqliteCommand("Vacuum Into ?", cn.Cn)
-                    c.Parameters.AddWithValue("?", System.Data.OleDb.OleDbConnection.DataSource(DestConnection))
+                    c.Parameters.Add(New SqliteParameter With {.Value = System.Data.OleDb.OleDbConnection.DataSource(DestConnection)})
                     c.ExecuteNonQuery()
                 End Using
             End Using

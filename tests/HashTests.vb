@@ -1,5 +1,6 @@
 Imports CfFlKanri
 
+<Collection("UI")>
 Public Class HashTests
     <Fact>
     Sub KnownContentGivesItsCrc32Md5AndSha1()

@@ -1,0 +1,177 @@
+Imports CfFlKanri
+
+''' <summary>
+''' The jobs of the main window, each done as a person would: through its boxes, buttons and menus.
+''' </summary>
+<Collection("UI")>
+Public Class Form1Tests
+
+    <Fact>
+    Sub StartListsTheKanriSelectsTheLastChosenAndShowsItsFiles()
+        Dim f As Form1 = Kidou()
+        Touroku(f, "A", "x", Folder("st1", "a.txt", "1"))
+        Touroku(f, "B", "y", Folder("st2", "b.txt", "2"))
+        UI(Sub() f.ComboBox1.SelectedIndex = 0)
+        f = Kidou(True)
+        UI(Sub()
+               Assert.Equal({"A", "B"}, f.ComboBox1.Items.Cast(Of String).ToArray)
+               Assert.Equal("A", f.LabelMOTO.Text)
+               Assert.Equal({"a.txt"}, Retu(f.DataGridView1, 1))
+           End Sub)
+    End Sub
+
+    <Fact>
+    Sub KanriAreAddedAndDeletedWithTheirSikibetu()
+        Dim f As Form1 = Kidou()
+        Touroku(f, "A", "x", Folder("kd1", "a.txt", "1"))
+        Touroku(f, "B", "y", Folder("kd2", "b.txt", "2"))
+        Kotaeru(DialogResult.Yes)
+        UI(Sub()
+               Assert.Equal("B", f.LabelMOTO.Text)
+               f.ButtonKanriDel.PerformClick()
+               Assert.Equal({"A"}, f.ComboBox1.Items.Cast(Of String).ToArray)
+               Assert.Equal({"a.txt"}, Retu(f.DataGridView1, 1))
+               Assert.Equal(1, f.ComboBox2.Items.Count)
+           End Sub)
+    End Sub
+
+    <Fact>
+    Sub KanriOrderIsChangedThroughFormHyoujijyun()
+        Dim f As Form1 = Kidou()
+        Touroku(f, "A", "x", Folder("jy1", "a.txt", "1"))
+        Touroku(f, "B", "y", Folder("jy2", "b.txt", "2"))
+        Tokini("Form表示順", Sub(h As Form表示順)
+                                 h.DataGridView1.Focus()
+                                 h.DataGridView1.CurrentCell = h.DataGridView1(2, 0)
+                                 h.Button2.Focus()
+                                 h.Button2.PerformClick()
+                                 h.ButtonSTART.PerformClick()
+                             End Sub)
+        Kotaeru(DialogResult.OK)
+        UI(Sub()
+               f.管理名表示順ToolStripMenuItem.PerformClick()
+               Assert.Equal({"B", "A"}, f.ComboBox1.Items.Cast(Of String).ToArray)
+           End Sub)
+    End Sub
+
+    <Fact>
+    Sub RegisteringAFolderListsItsFilesWithHashesFoldersAndSerial()
+        Dim f As Form1 = Kidou()
+        Touroku(f, "写真", "旅行", Folder("reg", "a.txt", "hello", "sub/b.txt", "bb") & vbCrLf)
+        UI(Sub()
+               Assert.Equal({"a.txt"}, Retu(f.DataGridView1, 1))
+               Assert.Equal({"3610a686", "5d41402abc4b2a76b9719d911017c592", "aaf4c61ddcc5e8a2dabede0f3b482cd9aea9434d", "Network", "\\tmp\cfkt\reg\", "旅行"},
+                            {f.DataGridView1(6, 0).Value, f.DataGridView1(7, 0).Value, f.DataGridView1(8, 0).Value, f.DataGridView1(9, 0).Value, f.DataGridView1(10, 0).Value, f.DataGridView1(14, 0).Value})
+               Assert.Equal("5", f.DataGridView1(4, 0).Value)
+               Assert.Equal(File.GetLastWriteTime("/tmp/cfkt/reg/a.txt").ToString("G"), f.DataGridView1(5, 0).Value)
+               Assert.Equal({"Network     \\tmp\cfkt\reg\"}, f.ListBox2.Items.Cast(Of String).ToArray)
+               Assert.Equal({"a.txt"}, Retu(f.DataGridView2, 1))
+               Assert.True(f.BackupSW)
+           End Sub)
+    End Sub
+
+    <Fact>
+    Sub SubfoldersAreRegisteredOnlyWhenAsked()
+        Dim f As Form1 = Kidou()
+        UI(Sub() f.CheckBox1.Checked = True)
+        Touroku(f, "K", "s", Folder("subf", "a.txt", "1", "sub/b.txt", "2"))
+        UI(Sub()
+               Assert.Equal({"a.txt", "b.txt"}, Retu(f.DataGridView1, 1).OrderBy(Function(x) x).ToArray)
+               Assert.Equal({"Network     \\tmp\cfkt\subf\", "Network     \\tmp\cfkt\subf\sub\"}, f.ListBox2.Items.Cast(Of String).OrderBy(Function(x) x).ToArray)
+           End Sub)
+    End Sub
+
+    <Fact>
+    Sub ReRegisteringShowsAnAddedFileAndHashesOnlyNewOrChangedFiles()
+        Dim f As Form1 = Kidou()
+        Touroku(f, "K", "s", Folder("rer", "a.txt", "1", "b.txt", "2"))
+        Dim T4Su As Integer = f.ClaDbSubs.RcSu("Select Count(*) From T4ファイル名", "T4ファイル名")
+        File.WriteAllText("/tmp/cfkt/rer/c.txt", "3")
+        File.SetLastWriteTime("/tmp/cfkt/rer/b.txt", Now.AddHours(1))
+        UI(Sub()
+               f.ComboBox2.SelectedIndex = 0
+               f.ButtonSyusei.PerformClick()
+               Assert.Equal({"a.txt", "b.txt", "c.txt"}, Retu(f.DataGridView1, 1).OrderBy(Function(x) x).ToArray)
+               Assert.Equal(1, f.ComboBox2.Items.Count)
+               Assert.Equal(T4Su + 2, f.ClaDbSubs.RcSu("Select Count(*) From T4ファイル名", "T4ファイル名"))
+           End Sub)
+    End Sub
+
+    <Fact>
+    Sub DeletingTheSikibetuEmptiesTheList()
+        Dim f As Form1 = Kidou()
+        Touroku(f, "K", "s", Folder("del", "a.txt", "1"))
+        Kotaeru(DialogResult.Yes)
+        UI(Sub()
+               f.ComboBox2.SelectedIndex = 0
+               f.ButtonSakujyo.PerformClick()
+               Assert.Empty(Retu(f.DataGridView1, 1))
+               Assert.Equal(0, f.ComboBox2.Items.Count)
+               Assert.Equal(0, f.ListBox2.Items.Count)
+           End Sub)
+    End Sub
+
+    <Fact>
+    Sub ABetumeiTypedInIsKeptAfterReload()
+        Dim f As Form1 = Kidou()
+        Touroku(f, "K", "s", Folder("bet", "a.txt", "1"))
+        UI(Sub() f.DataGridView1(2, 0).Value = "別の名前")
+        f = Kidou(True)
+        UI(Sub() Assert.Equal("別の名前", f.DataGridView1(2, 0).Value))
+    End Sub
+
+    <Fact>
+    Sub SearchPutsTheMatchingFilesOnTop()
+        Dim f As Form1 = Kidou()
+        Touroku(f, "K", "s", Folder("ser", "a.txt", "1", "Report.doc", "2", "z.txt", "3"))
+        Tokini("Form1検索", Sub(k As Form1検索)
+                              k.TextBox1.Text = "report"
+                              k.CheckBox1.Checked = False
+                              k.Button1.PerformClick()
+                          End Sub)
+        UI(Sub()
+               f.Button1.PerformClick()
+               Assert.Equal("Report.doc", f.DataGridView1(1, 0).Value)
+               Assert.Equal(3, f.DataGridView1.Rows.Count)
+               Assert.False(f.DataGridView1.Columns(0).Visible)
+           End Sub)
+    End Sub
+
+    <Fact>
+    Sub TheDuplicateListPutsEqualFilesSideBySide()
+        Dim f As Form1 = Kidou()
+        Touroku(f, "K", "s", Folder("dup", "b.txt", "same", "a.txt", "other", "c.txt", "same"))
+        UI(Sub()
+               f.TabControl1.SelectedTab = f.TabPage3
+               f.ButtonJyufuku1.PerformClick()
+               Dim h() As String = Retu(f.DataGridView3, 9)
+               Assert.Equal(h.OrderBy(Function(x) x, StringComparer.Ordinal).ToArray, h)
+               Assert.Equal(Retu(f.DataGridView3, 9)(0) = Retu(f.DataGridView3, 9)(1), Retu(f.DataGridView3, 2)(0) <> "a.txt")
+               f.ButtonJyufuku2.PerformClick()
+               Assert.Equal({"a.txt", "b.txt", "c.txt"}, Retu(f.DataGridView3, 2))
+           End Sub)
+    End Sub
+
+    <Fact>
+    Sub OpeningARowAsksExplorerForItsFileInItsFolder()
+        Dim f As Form1 = Kidou()
+        Touroku(f, "K", "s", Folder("hir", "a.txt", "1"))
+        Dim n As Integer = Explorer(0).Length
+        UI(Sub()
+               f.TabControl1.SelectedTab = f.TabPage1
+               DoubleClick(f.DataGridView1, 0)
+           End Sub)
+        ' Mono reads the arguments as a shell would, so the leading "\\" arrives as "\".
+        Assert.Equal("/select,\tmp\cfkt\hir\a.txt", Explorer(n + 1).Last)
+    End Sub
+
+    <Fact>
+    Sub LeavingAfterAChangeOffersABackup()
+        Dim f As Form1 = Kidou()
+        Touroku(f, "K", "s", Folder("end", "a.txt", "1"))
+        Kotaeru(DialogResult.No)
+        UI(Sub() f.Close())
+        Assert.Equal({"バックアップ"}, Kiita.ToArray)
+    End Sub
+
+End Class
