@@ -57,6 +57,7 @@ Partial Class Form1
         Me.Label2 = New System.Windows.Forms.Label
         Me.Label5 = New System.Windows.Forms.Label
         Me.Button1 = New System.Windows.Forms.Button
+        Me.ButtonCyudan = New System.Windows.Forms.Button
         Me.PanelSkbt = New System.Windows.Forms.Panel
         Me.Label6 = New System.Windows.Forms.Label
         Me.ComboBox2 = New System.Windows.Forms.ComboBox
@@ -71,7 +72,6 @@ Partial Class Form1
         Me.ButtonTouroku = New System.Windows.Forms.Button
         Me.ButtonSyusei = New System.Windows.Forms.Button
         Me.ButtonSakujyo = New System.Windows.Forms.Button
-        Me.ButtonCyudan = New System.Windows.Forms.Button
         Me.ListBox2 = New System.Windows.Forms.ListBox
         Me.DataGridView2 = New System.Windows.Forms.DataGridView
         Me.ButtonJyufuku1 = New System.Windows.Forms.Button
@@ -307,8 +307,8 @@ Partial Class Form1
         '
         'TabPage2
         '
-        Me.TabPage2.Controls.Add(Me.PanelSkbt)
         Me.TabPage2.Controls.Add(Me.ButtonCyudan)
+        Me.TabPage2.Controls.Add(Me.PanelSkbt)
         Me.TabPage2.Controls.Add(Me.ListBox2)
         Me.TabPage2.Controls.Add(Me.DataGridView2)
         Me.TabPage2.Name = "TabPage2"
@@ -367,6 +367,15 @@ Partial Class Form1
         Me.Button1.TabIndex = 12
         Me.Button1.Text = "検索(&S)"
         '
+        'ButtonCyudan
+        '
+        Me.ButtonCyudan.Name = "ButtonCyudan"
+        Me.ButtonCyudan.Enabled = False
+        Me.ButtonCyudan.Location = New System.Drawing.Point(554, 210)
+        Me.ButtonCyudan.Size = New System.Drawing.Size(110, 23)
+        Me.ButtonCyudan.TabIndex = 13
+        Me.ButtonCyudan.Text = "中断(&C)"
+        '
         'PanelSkbt
         '
         Me.PanelSkbt.Controls.Add(Me.Label6)
@@ -386,14 +395,14 @@ Partial Class Form1
         Me.PanelSkbt.Anchor = CType(System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
         Me.PanelSkbt.Location = New System.Drawing.Point(0, 0)
         Me.PanelSkbt.Size = New System.Drawing.Size(992, 240)
-        Me.PanelSkbt.TabIndex = 13
+        Me.PanelSkbt.TabIndex = 14
         '
         'Label6
         '
         Me.Label6.Name = "Label6"
         Me.Label6.AutoSize = True
         Me.Label6.Location = New System.Drawing.Point(6, 10)
-        Me.Label6.TabIndex = 14
+        Me.Label6.TabIndex = 15
         Me.Label6.Text = "識別名の選択"
         '
         'ComboBox2
@@ -404,14 +413,14 @@ Partial Class Form1
         Me.ComboBox2.Font = New System.Drawing.Font(System.Drawing.FontFamily.GenericMonospace, 9.0!)
         Me.ComboBox2.Location = New System.Drawing.Point(90, 6)
         Me.ComboBox2.Size = New System.Drawing.Size(780, 20)
-        Me.ComboBox2.TabIndex = 15
+        Me.ComboBox2.TabIndex = 16
         '
         'Label7
         '
         Me.Label7.Name = "Label7"
         Me.Label7.AutoSize = True
         Me.Label7.Location = New System.Drawing.Point(6, 40)
-        Me.Label7.TabIndex = 16
+        Me.Label7.TabIndex = 17
         Me.Label7.Text = "識別名"
         '
         'TextBox1
@@ -419,14 +428,14 @@ Partial Class Form1
         Me.TextBox1.Name = "TextBox1"
         Me.TextBox1.Location = New System.Drawing.Point(90, 36)
         Me.TextBox1.Size = New System.Drawing.Size(400, 19)
-        Me.TextBox1.TabIndex = 17
+        Me.TextBox1.TabIndex = 18
         '
         'Label8
         '
         Me.Label8.Name = "Label8"
         Me.Label8.AutoSize = True
         Me.Label8.Location = New System.Drawing.Point(6, 70)
-        Me.Label8.TabIndex = 18
+        Me.Label8.TabIndex = 19
         Me.Label8.Text = "フォルダ"
         '
         'TextBox2
@@ -439,7 +448,7 @@ Partial Class Form1
         Me.TextBox2.WordWrap = False
         Me.TextBox2.Location = New System.Drawing.Point(90, 66)
         Me.TextBox2.Size = New System.Drawing.Size(780, 110)
-        Me.TextBox2.TabIndex = 19
+        Me.TextBox2.TabIndex = 20
         '
         'ButtonSansyou
         '
@@ -447,7 +456,7 @@ Partial Class Form1
         Me.ButtonSansyou.Anchor = CType(System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
         Me.ButtonSansyou.Location = New System.Drawing.Point(880, 66)
         Me.ButtonSansyou.Size = New System.Drawing.Size(100, 23)
-        Me.ButtonSansyou.TabIndex = 20
+        Me.ButtonSansyou.TabIndex = 21
         Me.ButtonSansyou.Text = "参照(&R)"
         '
         'CheckBox1
@@ -455,7 +464,7 @@ Partial Class Form1
         Me.CheckBox1.Name = "CheckBox1"
         Me.CheckBox1.AutoSize = True
         Me.CheckBox1.Location = New System.Drawing.Point(90, 184)
-        Me.CheckBox1.TabIndex = 21
+        Me.CheckBox1.TabIndex = 22
         Me.CheckBox1.Text = "サブフォルダを含む"
         '
         'CheckBox2
@@ -463,7 +472,7 @@ Partial Class Form1
         Me.CheckBox2.Name = "CheckBox2"
         Me.CheckBox2.AutoSize = True
         Me.CheckBox2.Location = New System.Drawing.Point(250, 184)
-        Me.CheckBox2.TabIndex = 22
+        Me.CheckBox2.TabIndex = 23
         Me.CheckBox2.Text = "隠しフォルダを含む"
         '
         'ButtonKakunin
@@ -471,7 +480,7 @@ Partial Class Form1
         Me.ButtonKakunin.Name = "ButtonKakunin"
         Me.ButtonKakunin.Location = New System.Drawing.Point(90, 210)
         Me.ButtonKakunin.Size = New System.Drawing.Size(110, 23)
-        Me.ButtonKakunin.TabIndex = 23
+        Me.ButtonKakunin.TabIndex = 24
         Me.ButtonKakunin.Text = "抽出確認(&K)"
         '
         'ButtonTouroku
@@ -479,7 +488,7 @@ Partial Class Form1
         Me.ButtonTouroku.Name = "ButtonTouroku"
         Me.ButtonTouroku.Location = New System.Drawing.Point(206, 210)
         Me.ButtonTouroku.Size = New System.Drawing.Size(110, 23)
-        Me.ButtonTouroku.TabIndex = 24
+        Me.ButtonTouroku.TabIndex = 25
         Me.ButtonTouroku.Text = "新規登録(&T)"
         '
         'ButtonSyusei
@@ -487,7 +496,7 @@ Partial Class Form1
         Me.ButtonSyusei.Name = "ButtonSyusei"
         Me.ButtonSyusei.Location = New System.Drawing.Point(322, 210)
         Me.ButtonSyusei.Size = New System.Drawing.Size(110, 23)
-        Me.ButtonSyusei.TabIndex = 25
+        Me.ButtonSyusei.TabIndex = 26
         Me.ButtonSyusei.Text = "識別名の修正(&U)"
         '
         'ButtonSakujyo
@@ -495,17 +504,8 @@ Partial Class Form1
         Me.ButtonSakujyo.Name = "ButtonSakujyo"
         Me.ButtonSakujyo.Location = New System.Drawing.Point(438, 210)
         Me.ButtonSakujyo.Size = New System.Drawing.Size(110, 23)
-        Me.ButtonSakujyo.TabIndex = 26
+        Me.ButtonSakujyo.TabIndex = 27
         Me.ButtonSakujyo.Text = "識別名の削除(&D)"
-        '
-        'ButtonCyudan
-        '
-        Me.ButtonCyudan.Name = "ButtonCyudan"
-        Me.ButtonCyudan.Enabled = False
-        Me.ButtonCyudan.Location = New System.Drawing.Point(554, 210)
-        Me.ButtonCyudan.Size = New System.Drawing.Size(110, 23)
-        Me.ButtonCyudan.TabIndex = 27
-        Me.ButtonCyudan.Text = "中断(&C)"
         '
         'ListBox2
         '
@@ -639,6 +639,7 @@ Partial Class Form1
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents Label5 As System.Windows.Forms.Label
     Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents ButtonCyudan As System.Windows.Forms.Button
     Friend WithEvents PanelSkbt As System.Windows.Forms.Panel
     Friend WithEvents Label6 As System.Windows.Forms.Label
     Friend WithEvents ComboBox2 As System.Windows.Forms.ComboBox
@@ -653,7 +654,6 @@ Partial Class Form1
     Friend WithEvents ButtonTouroku As System.Windows.Forms.Button
     Friend WithEvents ButtonSyusei As System.Windows.Forms.Button
     Friend WithEvents ButtonSakujyo As System.Windows.Forms.Button
-    Friend WithEvents ButtonCyudan As System.Windows.Forms.Button
     Friend WithEvents ListBox2 As System.Windows.Forms.ListBox
     Friend WithEvents DataGridView2 As System.Windows.Forms.DataGridView
     Friend WithEvents ButtonJyufuku1 As System.Windows.Forms.Button

@@ -1,7 +1,6 @@
 ' Stand-in for Excel (ProgId "Excel.Application"), which this machine lacks: the members the program's
 ' export calls late-bound. The cells keep the values written to them, and SaveAs writes them to the
 ' file, one line a row, a tab between cells.
-Imports System.Drawing
 
 <System.Runtime.InteropServices.ProgId("Excel.Application")>
 Public Class ExcelApplication

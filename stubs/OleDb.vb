@@ -1,6 +1,5 @@
 ' Stand-in for the Jet OLE DB provider (System.Data.OleDb) and JRO.JetEngine: the classes and members
 ' the program calls, handing its Jet SQL on to SQLite through Mono.Data.Sqlite.
-Imports System.Text.RegularExpressions
 Imports Mono.Data.Sqlite
 
 Namespace Global.System.Data.OleDb
