@@ -71,6 +71,18 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Sub AMissingFolderIsRefusedAndNothingIsStored()
+        Dim f As Form1 = Kidou()
+        Kotaeru(DialogResult.OK)
+        Touroku(f, "K", "s", "\\tmp\cfkt\nowhere")
+        UI(Sub()
+               Assert.Equal({"[新規登録(&T)]"}, Kiita.ToArray)
+               Assert.Equal(0, f.ComboBox2.Items.Count)
+               Assert.False(f.ButtonCyudan.Enabled)
+           End Sub)
+    End Sub
+
+    <Fact>
     Sub SubfoldersAreRegisteredOnlyWhenAsked()
         Dim f As Form1 = Kidou()
         UI(Sub() f.CheckBox1.Checked = True)
