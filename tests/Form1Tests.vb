@@ -36,21 +36,24 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Sub KanriOrderIsChangedThroughFormHyoujijyun()
+    Sub KanriAndSikibetuOrderIsChangedThroughFormHyoujijyun()
         Dim f As Form1 = Kidou()
         Touroku(f, "A", "x", Folder("jy1", "a.txt", "1"))
         Touroku(f, "B", "y", Folder("jy2", "b.txt", "2"))
-        Tokini("Form表示順", Sub(h As Form表示順)
-                                 h.DataGridView1.Focus()
-                                 h.DataGridView1.CurrentCell = h.DataGridView1(2, 0)
-                                 h.Button2.Focus()
-                                 h.Button2.PerformClick()
-                                 h.ButtonSTART.PerformClick()
-                             End Sub)
-        Kotaeru(DialogResult.OK)
+        For Each menu As ToolStripMenuItem In {f.管理名表示順ToolStripMenuItem, f.識別名表示順ToolStripMenuItem}
+            Tokini("Form表示順", Sub(h As Form表示順)
+                                     h.DataGridView1.Focus()
+                                     h.DataGridView1.CurrentCell = h.DataGridView1(2, 0)
+                                     h.Button2.Focus()
+                                     h.Button2.PerformClick()
+                                     h.ButtonSTART.PerformClick()
+                                 End Sub)
+            Kotaeru(DialogResult.OK)
+            UI(Sub() menu.PerformClick())
+        Next
         UI(Sub()
-               f.管理名表示順ToolStripMenuItem.PerformClick()
                Assert.Equal({"B", "A"}, f.ComboBox1.Items.Cast(Of String).ToArray)
+               Assert.Equal({"y", "x"}, Array.ConvertAll(f.ComboBox2.Items.Cast(Of String).ToArray, Function(i) i.Substring(12 + 68)))
            End Sub)
     End Sub
 
