@@ -230,7 +230,7 @@ Public Class Class共通＿DataGridView関連
                 End If
                 ' The array grows by one slot per match.
                 ReDim Preserve vIndex(vKs)
-                vIndex(vKs) = i
+                vIndex(vKs) = CType(SlaveDataGridView.DataSource, DataTable).Rows.IndexOf(SlaveDataGridView.Rows(i).DataBoundItem.Row)
                 vKs = vKs + 1
 
             Next
@@ -251,8 +251,8 @@ Public Class Class共通＿DataGridView関連
             Dim dtTable2 As DataTable
             Dim dv As DataView
             Dim drv As DataRowView
-            ' DataSource must be a DataTable whose row order matches the grid rows, because grid
-            ' row indices from the loop above are used as table row indices here.
+            ' DataSource must be a DataTable; the loop above kept the table row index of each
+            ' matching grid row, so a sorted grid still marks the right rows.
             dtTable = SlaveDataGridView.DataSource
             For i = 0 To dtTable.Rows.Count - 1
                 ' Every row is first numbered after the matches, then the matches get 1..Kss, so

@@ -356,7 +356,7 @@ Partial Class Form1
         Me.Label5.AutoSize = True
         Me.Label5.Location = New System.Drawing.Point(200, 540)
         Me.Label5.TabIndex = 11
-        Me.Label5.Text = "（ダブルクリック又はEnterでフォルダを開きます。別名はクリックして入力します。）"
+        Me.Label5.Text = "（ダブルクリックでフォルダを開きます。別名はクリックして入力します。）"
         '
         'Button1
         '

@@ -196,13 +196,6 @@ Public Class Form1
         If e.RowIndex >= 0 Then Hiraku(e.RowIndex)
     End Sub
 
-    Private Sub DataGridView1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DataGridView1.KeyDown
-        If e.KeyCode = Keys.Enter And DataGridView1.CurrentCell IsNot Nothing Then
-            e.Handled = True
-            Hiraku(DataGridView1.CurrentCell.RowIndex)
-        End If
-    End Sub
-
     ''' <summary>
     ''' Opens the row's file in its folder, on whichever drive now holds its volume serial.
     ''' </summary>

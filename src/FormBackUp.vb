@@ -520,8 +520,8 @@ Public Class FormBackUp
         End If
 
         ' /root opens Explorer with this folder as its root. The quotes keep a path containing
-        ' spaces as one argument.
-        System.Diagnostics.Process.Start("EXPLORER.EXE", "/root,""" & STRBACKUPFLD & """")
+        ' spaces as one argument; the trailing "\" is left off, or it would escape the closing quote.
+        System.Diagnostics.Process.Start("EXPLORER.EXE", "/root,""" & STRBACKUPFLD.TrimEnd("\"c) & """")
     End Sub
 
 End Class

@@ -75,6 +75,20 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Sub TheBackupFolderOpensInExplorer()
+        Dim f As Form1 = Kidou()
+        Folder("bko")
+        Dim n As Integer = Explorer(0).Length
+        Tokini("FormBackUp", Sub(b As FormBackUp)
+                               b.TextBoxSYTU.Text = "\\tmp\cfkt\bko"
+                               b.Button1.PerformClick()
+                               b.Close()
+                           End Sub)
+        UI(Sub() f.バックアップToolStripMenuItem.PerformClick())
+        Assert.Equal("/root,\tmp\cfkt\bko", Explorer(n + 1).Last)
+    End Sub
+
+    <Fact>
     Sub DrivesAreListedWithASerialThatMapsBackToTheDrive()
         Dim d As ClassDrvChk = Nothing
         UI(Sub() d = New ClassDrvChk(New String() {""}))

@@ -136,7 +136,7 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Sub SearchPutsTheMatchingFilesOnTop()
+    Sub SearchAfterASortPutsTheMatchingFileOnTop()
         Dim f As Form1 = Kidou()
         Touroku(f, "K", "s", Folder("ser", "a.txt", "1", "Report.doc", "2", "z.txt", "3"))
         Tokini("Form1検索", Sub(k As Form1検索)
@@ -145,7 +145,9 @@ Public Class Form1Tests
                               k.Button1.PerformClick()
                           End Sub)
         UI(Sub()
-               f.Button1.PerformClick()
+               ' As a click on the ファイル名 header does: the grid's order is no longer the table's.
+               f.DataGridView1.Sort(f.DataGridView1.Columns(1), ComponentModel.ListSortDirection.Descending)
+               f.検索ToolStripMenuItem.PerformClick()
                Assert.Equal("Report.doc", f.DataGridView1(1, 0).Value)
                Assert.Equal(3, f.DataGridView1.Rows.Count)
                Assert.False(f.DataGridView1.Columns(0).Visible)
