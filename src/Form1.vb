@@ -149,6 +149,23 @@ Public Class Form1
             Dgv.Columns(Hyouji(i)).Width = Haba(i)
         Next
         Dgv.Columns(Migi).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+        Dgv.Columns(Migi).SortMode = DataGridViewColumnSortMode.Programmatic
+    End Sub
+
+    ''' <summary>
+    ''' A click on the shown size sorts by the hidden サイズ before it, and a second click reverses
+    ''' the order, as Form抽出確認＿ファイル名 does.
+    ''' </summary>
+    Private Sub DataGridView_ColumnHeaderMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles DataGridView1.ColumnHeaderMouseClick, DataGridView2.ColumnHeaderMouseClick, DataGridView3.ColumnHeaderMouseClick
+        Dim Dgv As DataGridView = sender
+        If Dgv.Columns(e.ColumnIndex).SortMode <> DataGridViewColumnSortMode.Programmatic Then Exit Sub
+        Dim Retu As DataGridViewColumn = Dgv.Columns(e.ColumnIndex - 1)
+        If Retu.Equals(Dgv.SortedColumn) And Dgv.SortOrder = SortOrder.Ascending Then
+            Dgv.Sort(Retu, ComponentModel.ListSortDirection.Descending)
+        Else
+            Dgv.Sort(Retu, ComponentModel.ListSortDirection.Ascending)
+        End If
+        Dgv.Columns(e.ColumnIndex).HeaderCell.SortGlyphDirection = Dgv.SortOrder
     End Sub
 
     ''' <summary>

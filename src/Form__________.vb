@@ -392,6 +392,8 @@ Public Class Form抽出確認＿ファイル名
                                                         5, _
                                                         yomiaragi, _
                                                         FuhyoujiTF)
+            ' SerMoji binds the grid to a copy, which makes every column anew.
+            Call DGVset()
             ' A count of zero means no name matched, and only then is the message shown.
             If 0 < kohoCount Then
                 Button1.Select()

@@ -24,6 +24,26 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Sub APreviewSearchKeepsTheHiddenColumnsHiddenAndPutsTheMatchOnTop()
+        Dim f As Form1 = Kidou()
+        Tokini("Form抽出確認＿ファイル名", Sub(k As Form抽出確認＿ファイル名)
+                                            Tokini("Form1検索", Sub(s As Form1検索)
+                                                                  s.TextBox1.Text = "doc"
+                                                                  s.Button1.PerformClick()
+                                                              End Sub)
+                                            k.検索ToolStripMenuItem.PerformClick()
+                                            Assert.Equal("b.doc", k.DataGridView1(0, 0).Value)
+                                            Assert.Equal({True, True, True, True, False, False, False}, k.DataGridView1.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.Visible).ToArray)
+                                            k.Close()
+                                        End Sub, Function(k As Form抽出確認＿ファイル名) k.DataGridView1.Enabled)
+        UI(Sub()
+               f.TabControl1.SelectedTab = f.TabPage2
+               f.TextBox2.Text = Folder("pse", "a.txt", "1", "c.txt", "3", "b.doc", "2")
+               f.ButtonKakunin.PerformClick()
+           End Sub)
+    End Sub
+
+    <Fact>
     Sub ExcelExportWritesTheChosenColumnsInTheirOrder()
         Dim f As Form1 = Kidou()
         Touroku(f, "表", "s", Folder("xls", "a.txt", "hello", "b.txt", "bb"))

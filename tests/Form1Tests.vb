@@ -155,6 +155,19 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Sub TheSizeHeaderSortsByNumberAndReversesOnASecondClick()
+        Dim f As Form1 = Kidou()
+        Touroku(f, "K", "s", Folder("siz", "a.txt", New String("x"c, 7), "b.txt", New String("x"c, 5000), "c.txt", New String("x"c, 60), "d.txt", New String("x"c, 800)))
+        Dim Click As Action = Sub() GetType(DataGridView).GetMethod("OnColumnHeaderMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.DataGridView1, {New DataGridViewCellMouseEventArgs(4, -1, 1, 1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))})
+        UI(Sub()
+               Click()
+               Assert.Equal({"7", "60", "800", "5,000"}, Retu(f.DataGridView1, 4))
+               Click()
+               Assert.Equal({"5,000", "800", "60", "7"}, Retu(f.DataGridView1, 4))
+           End Sub)
+    End Sub
+
+    <Fact>
     Sub TheDuplicateListPutsEqualFilesSideBySide()
         Dim f As Form1 = Kidou()
         Touroku(f, "K", "s", Folder("dup", "b.txt", "same", "a.txt", "other", "c.txt", "same"))
