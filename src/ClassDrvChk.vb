@@ -35,8 +35,8 @@ Public Class ClassDrvChk : Implements IDisposable
         ' After this line drivess is the last index, not the count.
         drivess = drivess - 1
 
-        ' A single empty line means list every drive, in the order GetDrives returns them.
-        If txtLine.Length <= 1 And txtLine(0) = "" Then
+        ' No lines, or a single empty line, means list every drive, in the order GetDrives returns them.
+        If txtLine.Length = 0 OrElse txtLine.Length <= 1 And txtLine(0) = "" Then
             For ii = 0 To drivess
                 ReDim Preserve DrvNｍStr(ii)
                 DrvNｍStr(ii) = twk(ii)
@@ -219,6 +219,10 @@ Public Class ClassDrvChk : Implements IDisposable
             If strFNM = "" Then
                 System.Diagnostics.Process.Start("EXPLORER.EXE", "/root,""" & strDA & """")
             Else
+                ' Ensures a separator between folder and file name, for the check and the /select argument.
+                If strDA.Substring(strDA.Length - 1, 1) <> "\" Then
+                    strDA = strDA & "\"
+                End If
                 If System.IO.File.Exists(strDA & strFNM) = True And Not strFNM = "" Then
 
                 Else
@@ -230,10 +234,6 @@ Public Class ClassDrvChk : Implements IDisposable
                                     "ファイルが存在しません。", _
                                     MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Exit Sub
-                End If
-                ' Ensures a separator between folder and file name for the /select argument.
-                If strDA.Substring(strDA.Length - 1, 1) <> "\" Then
-                    strDA = strDA & "\"
                 End If
                 System.Diagnostics.Process.Start("EXPLORER.EXE", "/select,""" & strDA & strFNM & """")
             End If

@@ -55,7 +55,7 @@ Public Class ClassSHA1MD5CRC32 : Implements IDisposable
 
             Try
                 'FileStreamオブジェクトを開く
-                Dim fs As New FileStream( _
+                Using fs As New FileStream( _
                     fileName, FileMode.Open, FileAccess.Read)
 
                 '計算する
@@ -96,6 +96,7 @@ Public Class ClassSHA1MD5CRC32 : Implements IDisposable
                 strCRC32 = s
                 System.Windows.Forms.Application.DoEvents()
                 fs.Close()
+                End Using
             Catch exs As Exception
                 R = MessageBox.Show(fileName & vbCr & " ファイルのハッシュ値 計算時にエラーが発生しました。" & vbCr & _
                                     "エラー番号 = " & Err.Number & vbCr & _

@@ -260,7 +260,7 @@ Public Class Class共通＿DB
                 ' read. Other event handlers can run here before the loop continues.
                 Application.DoEvents()
             End While
-            KanriSu = i   '件数をカウント
+            If strMstNm = "M管理名" Then KanriSu = i   '件数をカウント
             DB1DataReader.Close()
             DB1Connection.Close()
             ret = False
@@ -788,8 +788,8 @@ Public Class Class共通＿DB
     End Function
 
     ''' <summary>
-    ''' Writes the three checksums for one ファイルID and sets FL更新日時 to the current time. Returns True
-    ''' on error.
+    ''' Writes the three checksums for one ファイルID; its FL更新日時 stays the file's own. Returns True on
+    ''' error.
     ''' </summary>
     Public Function EdtT4(ByVal IDNo As Integer, ByRef CRC32 As String, ByRef MD5 As String, ByRef SHA1 As String) As Boolean
         Dim ret As Boolean = False     '   エラー時のフラグ
@@ -797,7 +797,7 @@ Public Class Class共通＿DB
         Dim CmmLine As String    'SQL文字列
         '
         'T4ファイル名
-        CmmLine = "Update " & "T4ファイル名" & " Set FL更新日時 = '" & DateTime.Now.ToString & "' , " & "CRC32 = '" & CRC32 & "' , MD5 = '" & MD5 & "' , SHA1 = '" & SHA1 & "' Where " &
+        CmmLine = "Update " & "T4ファイル名" & " Set " & "CRC32 = '" & CRC32 & "' , MD5 = '" & MD5 & "' , SHA1 = '" & SHA1 & "' Where " &
             "ファイルID = " & IDNo.ToString
         Result = DbCmmSQL(CmmLine)
         If Result = True Then
@@ -1235,7 +1235,7 @@ ExitRtn:
         Dim DB1Command As OleDbCommand
         Dim DB1Connection As OleDbConnection
         Dim DB1DataReader As OleDbDataReader
-        Dim ret As Boolean = False
+        Dim ret As Boolean = True
         Dim i As Integer, fg As Integer  'レコード数
         Dim wkSIZ As Decimal
         Dim wkDATE As Date
@@ -1362,7 +1362,7 @@ ExitRtn:
         Dim DB1Command As OleDbCommand
         Dim DB1Connection As OleDbConnection
         Dim DB1DataReader As OleDbDataReader
-        Dim ret As Boolean = False
+        Dim ret As Boolean = True
         Dim i As Integer, fg As Integer  'レコード数
         Dim cmmLine As String
         Dim wkd As String
@@ -1514,7 +1514,7 @@ ExitRtn:
         Dim DB1Command As OleDbCommand
         Dim DB1Connection As OleDbConnection
         Dim DB1DataReader As OleDbDataReader
-        Dim ret As Boolean = False
+        Dim ret As Boolean = True
         Dim i As Integer, fg As Integer  'レコード数
         Dim cmmLine, wktSQL As String
         Dim wkd, wkd2, wkSQL As String     '
@@ -1683,13 +1683,13 @@ ExitRtn:
                 ' テーブルのレコード作成
                 DtRow = DtTbl.NewRow
                 DtRow(0) = i + 1  'データグリッドビューの行Noを追加  0ベースを１からに変える
-                ' 非表示 holds T2パス.重複無視, which PutPassData writes as False. It is read before the
-                ' file name check, but the row is added only when the name is not NULL.
-                wkb = DB1DataReader.GetBoolean(13)　'　非表示
-                DtRow(1) = wkb
                 obj = DB1DataReader.GetValue(0)
                 If obj Is DBNull.Value Then
                 Else
+                    ' 非表示 holds T2パス.重複無視, which PutPassData writes as False. It is read only with a
+                    ' file name, since a 識別 with no paths gives NULL for both.
+                    wkb = DB1DataReader.GetBoolean(13)　'　非表示
+                    DtRow(1) = wkb
                     DtRow(2) = obj.ToString
                     obj = DB1DataReader.GetValue(9)　'別名
                     If obj Is DBNull.Value Then

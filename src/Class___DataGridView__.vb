@@ -127,7 +127,7 @@ Public Class Class共通＿DataGridView関連
             ' CellSelect lets only the right-clicked cell show as selected while the menu is open.
             SlaveDataGridView.SelectionMode = DataGridViewSelectionMode.CellSelect
             SlaveDataGridView.CurrentCell = SlaveDataGridView(e.ColumnIndex, e.RowIndex)
-            strVR = SlaveDataGridView(e.ColumnIndex, e.RowIndex).Value
+            strVR = Convert.ToString(SlaveDataGridView(e.ColumnIndex, e.RowIndex).Value)
             intVR = e.RowIndex
             '右クリックされたセルのメニューをセット。
             e.ContextMenuStrip = SlaveContextMenuStrip1
@@ -199,7 +199,7 @@ Public Class Class共通＿DataGridView関連
             Dim strTgt As String
             For i = 0 To SlaveDataGridView.Rows.Count - 1
 
-                strTgt = SlaveDataGridView.Item(KenRetu, i).Value.ToString
+                strTgt = Convert.ToString(SlaveDataGridView.Item(KenRetu, i).Value)
 
                 Dim goNext As Boolean = False
                 If DaiSyou = True Then
@@ -297,6 +297,7 @@ Public Class Class共通＿DataGridView関連
             SlaveDataGridView.FirstDisplayedScrollingRowIndex = 0
 
         Catch ex As Exception
+            SlaveToolStripStatusLabel1.Text = "検索中にエラーが発生しました。" & ex.Message
             Err.Clear()
 
         End Try

@@ -437,7 +437,8 @@ strErr1:
         With openFileDialog1
 
             ' Each candidate is used only if the file exists. The order is the text box path, then
-            ' BtnTX, then the desktop.
+            ' BtnTX, then the desktop. A name left from an earlier use is not a candidate.
+            .FileName = ""
             If Trim(strChi) <> "" Then
                 wYbun5 = strChi
                 Try

@@ -517,7 +517,7 @@ ErrFin:
                 ' name. The file is then hashed and a new record is written.
                 If ID4 = 0 Then
                     ' The connection stays closed while the file is hashed and PutT4 runs. It is
-                    ' reopened only after a successful write.
+                    ' reopened after a successful write, or when the file is skipped.
                     ConFL.Close()
                     If ConFL IsNot Nothing Then
                         ConFL.Dispose()
@@ -532,9 +532,11 @@ ErrFin:
                     ErFl = False
                     Dim Wks As New ClassSHA1MD5CRC32(Ppth, CRChash, Mdhash, Hash, ErFl)
                     ' When hashing fails the file is skipped: no row is added and IY does not
-                    ' advance.
+                    ' advance. The connection is opened again for the files after it.
                     If ErFl Then
                         Wks.Dispose()
+                        ConFL = New OleDb.OleDbConnection(ClaDbSubs.StrSetuzoku)
+                        ConFL.Open()
                         Continue For
                     End If
                     DR(5) = CRChash
@@ -565,6 +567,8 @@ ErrFin:
 
                         If ErFl Then
                             Wks.Dispose()
+                            ConFL = New OleDb.OleDbConnection(ClaDbSubs.StrSetuzoku)
+                            ConFL.Open()
                             Continue For
                         End If
                         DR(5) = CRChash

@@ -172,7 +172,7 @@ Public Class Class共通＿コンボボックス
         i = SlaveComboBox.Items.Count
 
         '項目数の上限は、50個。
-        If i > 51 Then SlaveComboBox.Items.RemoveAt(i - 1)
+        If i > 50 Then SlaveComboBox.Items.RemoveAt(i - 1)
 
         SlaveComboBox.EndUpdate()
 

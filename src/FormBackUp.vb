@@ -308,6 +308,8 @@ Public Class FormBackUp
         strFILES = System.IO.Directory.GetFiles(strFOLDER, "CfFlKanri_*.bak")
 
         '逆順に並べ、日付の新しい順にする。
+        ' A folder is not always listed in name order, so the names, which sort in time order, are sorted first.
+        Array.Sort(strFILES, StringComparer.Ordinal)
         Array.Reverse(strFILES)
 
         ' With 5 or fewer backups nothing is deleted. With 7, entries 6 and 7 after the reverse,
@@ -402,7 +404,7 @@ Public Class FormBackUp
             Exit Sub
         End If
 
-        If Not Microsoft.VisualBasic.Left(strBACKUPFILE, 10) = "CfFlKanri_" And _
+        If Not Microsoft.VisualBasic.Left(System.IO.Path.GetFileName(strBACKUPFILE), 10) = "CfFlKanri_" Or _
            Not Microsoft.VisualBasic.Right(strBACKUPFILE, 4) = ".bak" Then
 
             MessageBox.Show(strBACKUPFILE & vbCr & vbCr & "バックアップファイルのファイル名ではありません。", _

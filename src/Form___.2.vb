@@ -83,7 +83,7 @@ Public Class Form表示順
                     Exit Sub
                 End If
                 DataGridView1RC = mR + 1
-                DataGridView1(mC, DataGridView1RC).Selected = True
+                DataGridView1.CurrentCell = DataGridView1(mC, DataGridView1RC)
                 MizuIrotuke(DataGridView1RC)
                 Exit Sub
             End If
@@ -107,7 +107,7 @@ Public Class Form表示順
                     Exit Sub
                 End If
                 DataGridView1RC = mR - 1
-                DataGridView1(mC, DataGridView1RC).Selected = True
+                DataGridView1.CurrentCell = DataGridView1(mC, DataGridView1RC)
                 MizuIrotuke(DataGridView1RC)
                 Exit Sub
             End If
@@ -119,7 +119,7 @@ Public Class Form表示順
                     Exit Sub
                 End If
                 DataGridView1RC = mR + 1
-                DataGridView1(mC, DataGridView1RC).Selected = True
+                DataGridView1.CurrentCell = DataGridView1(mC, DataGridView1RC)
                 MizuIrotuke(DataGridView1RC)
                 Exit Sub
             End If
@@ -298,8 +298,9 @@ Public Class Form表示順
         LineShape1.Visible = True
         LineShape12.Visible = True
         Try
-            ' Reselects the remembered row. If that index is out of range, it falls back to 0.
-            DataGridView1(2, DataGridView1RC).Selected = True
+            ' Reselects the remembered row as the current one, so that Leave keeps it. If that index is
+            ' out of range, it falls back to 0.
+            DataGridView1.CurrentCell = DataGridView1(2, DataGridView1RC)
         Catch ex As Exception
             DataGridView1RC = 0
             Err.Clear()

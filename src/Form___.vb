@@ -319,7 +319,7 @@ Public Class Form一覧表
                     e.Handled = True
                     If DGrow > 0 Then
                         DataGridView1RC = DGrow - 1
-                        DataGridView1(DGcol, DataGridView1RC).Selected = True
+                        DataGridView1.CurrentCell = DataGridView1(DGcol, DataGridView1RC)
                         MizuIrotuke(DataGridView1RC)
                         Exit Sub
                     End If
@@ -334,7 +334,7 @@ Public Class Form一覧表
                     e.Handled = True
                     If DGrow + 1 < DataGridView1.Rows.Count Then
                         DataGridView1RC = DGrow + 1
-                        DataGridView1(DGcol, DataGridView1RC).Selected = True
+                        DataGridView1.CurrentCell = DataGridView1(DGcol, DataGridView1RC)
                         MizuIrotuke(DataGridView1RC)
                         Exit Sub
                     End If
@@ -910,13 +910,13 @@ Public Class Form一覧表
                 ii = DataGridView1(4, i).Value
                 Select Case ii
                     Case 0   '　項目No
-                        ZU = ZU & "<td class=" & DQQ & "TR3" & DQQ & ">" & DataGridView1(3, i).Value.ToString & "</td>"
+                        ZU = ZU & "<td class=" & DQQ & "TR3" & DQQ & ">" & System.Net.WebUtility.HtmlEncode(DataGridView1(3, i).Value.ToString) & "</td>"
 
                     Case 4   ' 数字タイプ項目
-                        ZU = ZU & "<td class=" & DQQ & "TR3" & DQQ & ">" & DataGridView1(3, i).Value.ToString & "</td>"
+                        ZU = ZU & "<td class=" & DQQ & "TR3" & DQQ & ">" & System.Net.WebUtility.HtmlEncode(DataGridView1(3, i).Value.ToString) & "</td>"
 
                     Case Else
-                        ZU = ZU & "<td class=" & DQQ & "TR2" & DQQ & ">" & DataGridView1(3, i).Value.ToString & "</td>"
+                        ZU = ZU & "<td class=" & DQQ & "TR2" & DQQ & ">" & System.Net.WebUtility.HtmlEncode(DataGridView1(3, i).Value.ToString) & "</td>"
 
                 End Select
             End If
@@ -939,9 +939,9 @@ Public Class Form一覧表
                             ' Str reserves a leading position for the sign, so Str(1) gives " 1".
                             ZU = ZU & "<td class=" & DQQ & "TD3" & DQQ & ">" & Str(im + 1) & "</td>"
                         Case 4   ' 数字タイプ項目
-                            ZU = ZU & "<td class=" & DQQ & "TD3" & DQQ & ">" & Form1.DataGridView1(ii, im).Value.ToString & "</td>"
+                            ZU = ZU & "<td class=" & DQQ & "TD3" & DQQ & ">" & System.Net.WebUtility.HtmlEncode(Form1.DataGridView1(ii, im).Value.ToString) & "</td>"
                         Case Else
-                            ZU = ZU & "<td class=" & DQQ & "TD2" & DQQ & ">" & Form1.DataGridView1(ii, im).Value.ToString & "</td>"
+                            ZU = ZU & "<td class=" & DQQ & "TD2" & DQQ & ">" & System.Net.WebUtility.HtmlEncode(Form1.DataGridView1(ii, im).Value.ToString) & "</td>"
                     End Select
                 End If
             Next
@@ -1058,50 +1058,50 @@ Public Class Form一覧表
                             w = 5
                         Case 1   '　項目Name -----------------------------------------------------------
                             w = 50
-                            With .Range(.Cells(1, r + 1), .Cells(row + 1, r + 1))
+                            With .Range(.Cells(1, Retu + 1), .Cells(row + 2, Retu + 1))
                                 .HorizontalAlignment = -4131   '左寄せ
                             End With
 
                         Case 2   '　項目Name -----------------------------------------------------------
                             w = 50
-                            With .Range(.Cells(1, r + 1), .Cells(row + 1, r + 1))
+                            With .Range(.Cells(1, Retu + 1), .Cells(row + 2, Retu + 1))
                                 .HorizontalAlignment = -4131   '左寄せ
                             End With
 
                         Case 4   '　サイズ -----------------------------------------------------------
                             w = 15
-                            With .Range(.Cells(1, r + 1), .Cells(row + 1, r + 1))
+                            With .Range(.Cells(1, Retu + 1), .Cells(row + 2, Retu + 1))
                                 .HorizontalAlignment = -4152  ' '右寄せ
                             End With
 
                         Case 5   ' CreationTime -----------------------------------------------------------
                             w = 18
-                            With .Range(.Cells(1, r + 1), .Cells(row + 1, r + 1))
+                            With .Range(.Cells(1, Retu + 1), .Cells(row + 2, Retu + 1))
                                 .HorizontalAlignment = -4131   '左寄せ
                             End With
 
                         Case 6   ' CRC32 - -----------------------------------------------------------
                             w = 8
-                            With .Range(.Cells(1, r + 1), .Cells(row + 1, r + 1))
+                            With .Range(.Cells(1, Retu + 1), .Cells(row + 2, Retu + 1))
                                 .HorizontalAlignment = -4131   '左寄せ
                             End With
 
                         Case 7   ' MD5 - -----------------------------------------------------------
                             w = 33
-                            With .Range(.Cells(1, r + 1), .Cells(row + 1, r + 1))
+                            With .Range(.Cells(1, Retu + 1), .Cells(row + 2, Retu + 1))
                                 .HorizontalAlignment = -4131   '左寄せ
                             End With
 
 
                         Case 8   'SHA-1 -----------------------------------------------------------
                             w = 40
-                            With .Range(.Cells(1, r + 1), .Cells(row + 1, r + 1))
+                            With .Range(.Cells(1, Retu + 1), .Cells(row + 2, Retu + 1))
                                 .HorizontalAlignment = -4131   '左寄せ
                             End With
 
                         Case 9   '　VolumeSerialNumber' -----------------------------------------------------------
                             w = 20
-                            With .Range(.Cells(1, r + 1), .Cells(row + 1, r + 1))
+                            With .Range(.Cells(1, Retu + 1), .Cells(row + 2, Retu + 1))
                                 .HorizontalAlignment = -4131   '左寄せ
                             End With
 
@@ -1159,8 +1159,8 @@ Public Class Form一覧表
                 ' &A prints the sheet name, and &P / &N print the page number and page count.
                 .CenterHeader = "&A"                      'シート名　CenterHeaderは例です。
                 .CenterFooter = "&P / &N ページ"          'center footer
-                ' Rows 1 to 3 and columns A to B repeat on every printed page.
-                .PrintTitleRows = "$1:$3"                 '行の固定
+                ' The header row and columns A to B repeat on every printed page.
+                .PrintTitleRows = "$1:$1"                 '行の固定
                 .PrintTitleColumns = "$A:$B"              '列の固定
                 .Zoom = 50                                '印刷倍率
             End With
@@ -1226,10 +1226,10 @@ Public Class Form一覧表
                             '項目No
                         Case 1
                             '項目Name
-                            .Rows(Retu).EntireColumn.AutoFit() '自動サイズの場合
+                            .Columns(Retu + 1).EntireColumn.AutoFit() '自動サイズの場合
                         Case 2
                             '項目Name
-                            .Rows(Retu).EntireColumn.AutoFit() '自動サイズの場合
+                            .Columns(Retu + 1).EntireColumn.AutoFit() '自動サイズの場合
                         Case 4
                             '項目 数字
                         Case 5
@@ -1244,10 +1244,10 @@ Public Class Form一覧表
                             '　VolumeSerialNumber
                         Case 10
                             '　フォルダ
-                            .Rows(Retu).EntireColumn.AutoFit() '自動サイズの場合
+                            .Columns(Retu + 1).EntireColumn.AutoFit() '自動サイズの場合
                         Case 11
                             '　識別
-                            .Rows(Retu).EntireColumn.AutoFit() '自動サイズの場合
+                            .Columns(Retu + 1).EntireColumn.AutoFit() '自動サイズの場合
                     End Select
                     Retu = Retu + 1
                 End If
@@ -1325,7 +1325,7 @@ Syuryo:
         Next
         ' Drops the trailing comma left by the loop.
         ii = Len(ZU) - 1
-        ZU = Strings.Left(ZU, ii)
+        ZU = Strings.Left(ZU, Math.Max(ii, 0))
         sb.Append(ZU & vbCrLf)
 
         '-------------------------------------------------------------------
@@ -1346,7 +1346,7 @@ Syuryo:
                 End If
             Next
             ii = Len(ZU) - 1
-            ZU = Strings.Left(ZU, ii)
+            ZU = Strings.Left(ZU, Math.Max(ii, 0))
             sb.Append(ZU & vbCrLf)
         Next
 
@@ -1411,7 +1411,7 @@ Syuryo:
         Next
         ' Drops the trailing tab left by the loop.
         ii = Len(ZU) - 1
-        ZU = Strings.Left(ZU, ii)
+        ZU = Strings.Left(ZU, Math.Max(ii, 0))
         sb.Append(ZU & vbCrLf)
 
         '-------------------------------------------------------------------
@@ -1432,7 +1432,7 @@ Syuryo:
                 End If
             Next
             ii = Len(ZU) - 1
-            ZU = Strings.Left(ZU, ii)
+            ZU = Strings.Left(ZU, Math.Max(ii, 0))
             sb.Append(ZU & vbCrLf)
         Next
 
@@ -1584,7 +1584,7 @@ Syuryo:
             stArray = New ArrayList()
             ' Code page 932 is Shift_JIS, the same encoding SThozon writes with. Reading the file
             ' in another encoding would garble the Japanese item names.
-            Dim parser As New FileIO.TextFieldParser( _
+            Using parser As New FileIO.TextFieldParser( _
                csvFileName, _
                System.Text.Encoding.GetEncoding(932))
 
@@ -1598,6 +1598,7 @@ Syuryo:
                 stArray.Add(fields)
             End While
             parser.Close()
+            End Using
 
             '-------------- データテーブル ＆ データグリッドビュー設定 -------------------------------
 
@@ -1882,7 +1883,7 @@ Syuryo:
             ' be added again. Without that, one key press would run it several times.
             RemoveHandler tb.KeyPress, AddressOf dataGridViewTextBox_KeyPress
 
-            If dgv.CurrentCell.OwningColumn.Index = 2 Then
+            If dgv.CurrentCell.OwningColumn.Index = 3 Then
                 AddHandler tb.KeyPress, _
                     AddressOf dataGridViewTextBox_KeyPress
             End If

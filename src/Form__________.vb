@@ -28,6 +28,10 @@ Public Class Form抽出確認＿ファイル名
 
     Private MOTOline0() As String = {""}
     Private DataGridView1RC As Integer
+    ''' <summary>
+    ''' The row Enter was pressed on, kept before the grid moves down on it.
+    ''' </summary>
+    Private EnterRC As Integer
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Me.Close()
@@ -169,14 +173,14 @@ Public Class Form抽出確認＿ファイル名
                     ' Marking Enter handled stops the beep and keeps the grid from handling it
                     ' again.
                     e.Handled = True
-                    yy = DataGridView1.CurrentCell.RowIndex
+                    yy = EnterRC
                     xx = DataGridView1.CurrentCell.ColumnIndex
                     ' By the time the form sees Enter, the grid has already moved the current cell
-                    ' down one row, so yy - 1 is taken as the row Enter was pressed on and the
-                    ' current cell is put back there.
-                    DataGridView1.CurrentCell = DataGridView1(xx, yy - 1)
+                    ' down one row (but on the last row), so the current cell is put back on the row
+                    ' Enter was pressed on.
+                    DataGridView1.CurrentCell = DataGridView1(xx, yy)
                     MsgBoxResult = MessageBox.Show("" _
-                                           & DataGridView1(0, yy - 1).Value _
+                                           & DataGridView1(0, yy).Value _
                                            & vbCr & vbCr _
                                            & " フォルダを開きますか？", _
                                            "フォルダを開きますか？", _
@@ -185,7 +189,7 @@ Public Class Form抽出確認＿ファイル名
                                            MessageBoxDefaultButton.Button1)
                     If MsgBoxResult = System.Windows.Forms.DialogResult.Yes Then
                         ' FdrOpen uses yy only for its range check; the row it opens is the
-                        ' current cell, which was set to yy - 1 above.
+                        ' current cell, which was set to yy above.
                         FdrOpen(yy)
                     End If
                     Exit Sub
@@ -341,6 +345,10 @@ Public Class Form抽出確認＿ファイル名
     ''' The row saved on Leave gets its column 1 cell selected again. If that row is no longer
     ''' valid, the saved row falls back to 0.
     ''' </summary>
+    Private Sub DataGridView1_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs) Handles DataGridView1.PreviewKeyDown
+        If e.KeyCode = Keys.Enter And DataGridView1.CurrentCell IsNot Nothing Then EnterRC = DataGridView1.CurrentCell.RowIndex
+    End Sub
+
     Private Sub DataGridView1_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView1.Enter
         LineShape2.Visible = True
         LineShape1.Visible = True

@@ -105,6 +105,8 @@ Public Class ExcelRange
     Public Borders As New ExcelBorders
 
     Friend Sub New(ByVal owner As ExcelWorksheet, ByVal r1 As Integer, ByVal c1 As Integer, ByVal r2 As Integer, ByVal c2 As Integer)
+        ' Rows and columns count from 1, as in Excel.
+        If r1 < 1 Or c1 < 1 Then Throw New ArgumentOutOfRangeException("row, column", "Rows and columns count from 1.")
         Sheet = owner
         Row1 = r1
         Column1 = c1

@@ -10,17 +10,25 @@ Public Class DialogTests
     Sub APreviewedFileOpensInExplorerWithItsFullPath()
         Dim f As Form1 = Kidou()
         Dim n As Integer = Explorer(0).Length
+        Dim Sakigo As String = ""
         Tokini("Form抽出確認＿ファイル名", Sub(k As Form抽出確認＿ファイル名)
                                             Assert.Equal({"a.txt", "b.txt"}, Retu(k.DataGridView1, 0).OrderBy(Function(x) x).ToArray)
                                             DoubleClick(k.DataGridView1, Array.IndexOf(Retu(k.DataGridView1, 0), "b.txt"))
+                                            ' Enter on the last row, where the grid cannot move down, opens that row's file.
+                                            k.DataGridView1.Focus()
+                                            k.DataGridView1.CurrentCell = k.DataGridView1(0, 1)
+                                            Sakigo = k.DataGridView1(0, 1).Value
+                                            Kii(k.DataGridView1, "OnPreviewKeyDown", New PreviewKeyDownEventArgs(Keys.Enter))
+                                            Kii(k, "OnKeyPress", New KeyPressEventArgs(ChrW(Keys.Enter)))
                                             k.Close()
                                         End Sub, Function(k As Form抽出確認＿ファイル名) k.DataGridView1.Enabled)
+        Kotaeru(DialogResult.Yes)
         UI(Sub()
                f.TabControl1.SelectedTab = f.TabPage2
                f.TextBox2.Text = Folder("pre", "a.txt", "1", "b.txt", "2")
                f.ButtonKakunin.PerformClick()
            End Sub)
-        Assert.Equal("/select,\tmp\cfkt\pre\b.txt", Explorer(n + 1).Last)
+        Assert.Equal({"/select,\tmp\cfkt\pre\b.txt", "/select,\tmp\cfkt\pre\" & Sakigo}, Explorer(n + 2).Skip(n).ToArray)
     End Sub
 
     <Fact>
@@ -64,31 +72,55 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Sub TheLayoutGridsKeysMoveRowByRow()
+        Dim f As Form1 = Kidou()
+        Tokini("Form一覧表", Sub(k As Form一覧表)
+                              k.DataGridView1.Focus()
+                              k.DataGridView1.CurrentCell = k.DataGridView1(3, 0)
+                              For Each key As Keys In {Keys.Down, Keys.Down, Keys.Up, Keys.Down}
+                                  Kii(k, "OnKeyDown", New KeyEventArgs(key))
+                              Next
+                              Assert.Equal(2, k.DataGridView1.CurrentCell.RowIndex)
+                              k.Close()
+                          End Sub)
+        UI(Sub() f.CSVToolStripMenuItem.PerformClick())
+    End Sub
+
+    <Fact>
     Sub BackupLeavesABakAndACompactedDatabaseAndRestoreBringsItBack()
         Dim f As Form1 = Kidou()
         Touroku(f, "K", "s", Folder("bak", "a.txt", "1"))
-        If Directory.Exists("/tmp/cfkt/backup") Then Directory.Delete("/tmp/cfkt/backup", True)
+        ' Six older backups: the oldest two go, so that five are kept.
+        Dim old() As String = Enumerable.Range(1, 6).Select(Function(d) "CfFlKanri_2020年01月0" & d & "日00時00分00秒.bak").ToArray
+        Folder("backup", old.SelectMany(Function(x) {x, ""}).ToArray)
         Tokini("FormBackUp", Sub(b As FormBackUp)
                                b.TextBoxSYTU.Text = "/tmp/cfkt/backup"
                                b.ButtonSTART.PerformClick()
                            End Sub)
-        Kotaeru(DialogResult.Yes, DialogResult.OK)
+        Kotaeru(DialogResult.OK)
         UI(Sub() f.バックアップToolStripMenuItem.PerformClick())
-        Dim bak() As String = Directory.GetFiles("/tmp/cfkt/backup", "CfFlKanri_*.bak")
+        Dim bak() As String = Directory.GetFiles("/tmp/cfkt/backup", "CfFlKanri_*.bak").Select(Function(x) Path.GetFileName(x)).Except(old).ToArray
         Assert.Single(bak)
+        Assert.Equal(old.Skip(2).Concat(bak).OrderBy(Function(x) x), Directory.GetFiles("/tmp/cfkt/backup").Select(Function(x) Path.GetFileName(x)).OrderBy(Function(x) x))
         Assert.False(File.Exists(Application.StartupPath & "/CfFlKanri_S.mdb"))
         Kotaeru(DialogResult.Yes)
         UI(Sub()
                f.ButtonKanriDel.PerformClick()
                Assert.Equal(0, f.ComboBox1.Items.Count)
            End Sub)
+        ' A file not named as a backup is refused, whatever its folder.
+        File.Copy("/tmp/cfkt/backup/" & bak(0), "/tmp/cfkt/other.bak", True)
         Tokini("FormBackUp", Sub(b As FormBackUp)
-                               b.TextBoxSYTU.Text = bak(0)
+                               b.TextBoxSYTU.Text = "/tmp/cfkt/other.bak"
+                               b.ButtonR.PerformClick()
+                               b.TextBoxSYTU.Text = "/tmp/cfkt/backup/" & bak(0)
                                b.ButtonR.PerformClick()
                            End Sub)
-        Kotaeru(DialogResult.Yes, DialogResult.OK)
+        Kiita.Clear()
+        Kotaeru(DialogResult.OK, DialogResult.Yes, DialogResult.OK)
         UI(Sub()
                f.復元ToolStripMenuItem.PerformClick()
+               Assert.Equal("バックアップファイルではありません。", Kiita(0))
                Assert.Equal({"K"}, f.ComboBox1.Items.Cast(Of String).ToArray)
                Assert.Equal({"a.txt"}, Retu(f.DataGridView1, 1))
            End Sub)
@@ -112,6 +144,8 @@ Public Class DialogTests
     Sub DrivesAreListedWithASerialThatMapsBackToTheDrive()
         Dim d As ClassDrvChk = Nothing
         UI(Sub() d = New ClassDrvChk(New String() {""}))
+        Assert.Equal({"/"}, d.DrvNｍStr)
+        UI(Sub() d = New ClassDrvChk(New String() {}))
         Assert.Equal({"/"}, d.DrvNｍStr)
         Assert.Matches("^[0-9A-F]{8}$", d.DrvSnStr(0))
         Assert.Equal("/:", d.DoraivSer(d.DrvSnStr(0)))

@@ -58,6 +58,38 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Sub TheOrderDialogsKeysMoveRowByRowAndItsButtonsMoveTheRowLeftHighlighted()
+        Dim f As Form1 = Kidou()
+        Touroku(f, "A", "x", Folder("ky1", "a.txt", "1"))
+        Touroku(f, "B", "y", Folder("ky2", "b.txt", "2"))
+        Touroku(f, "C", "z", Folder("ky3", "c.txt", "3"))
+        Tokini("Form表示順", Sub(h As Form表示順)
+                                 h.DataGridView1.Focus()
+                                 h.DataGridView1.CurrentCell = h.DataGridView1(2, 0)
+                                 For Each k As Keys In {Keys.Down, Keys.Down, Keys.Up, Keys.Up}
+                                     Kii(h, "OnKeyDown", New KeyEventArgs(k))
+                                 Next
+                                 Assert.Equal(0, h.DataGridView1.CurrentCell.RowIndex)
+                                 For Each k As Keys In {Keys.Down, Keys.Down}
+                                     Kii(h, "OnKeyDown", New KeyEventArgs(k))
+                                 Next
+                                 Assert.Equal(2, h.DataGridView1.CurrentCell.RowIndex)
+                                 ' C goes up once; back in the grid and out again, it goes up once more.
+                                 h.Button1.Focus()
+                                 h.Button1.PerformClick()
+                                 h.DataGridView1.Focus()
+                                 h.Button1.Focus()
+                                 h.Button1.PerformClick()
+                                 h.ButtonSTART.PerformClick()
+                             End Sub)
+        Kotaeru(DialogResult.OK)
+        UI(Sub()
+               f.管理名表示順ToolStripMenuItem.PerformClick()
+               Assert.Equal({"C", "A", "B"}, f.ComboBox1.Items.Cast(Of String).ToArray)
+           End Sub)
+    End Sub
+
+    <Fact>
     Sub RegisteringAFolderListsItsFilesWithHashesFoldersAndSerial()
         Dim f As Form1 = Kidou()
         Touroku(f, "写真", "旅行", Folder("reg", "a.txt", "hello", "sub/b.txt", "bb") & vbCrLf)
@@ -86,6 +118,43 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Sub AFileThatCannotBeHashedIsSkippedAndTheFilesAfterItAreStored()
+        Dim f As Form1 = Kidou()
+        ' /proc/self/mem cannot be read from its start, as a locked file cannot.
+        Dim bad As String = Folder("hs1")
+        Process.Start("ln", "-s /proc/self/mem /tmp/cfkt/hs1/mem.bin").WaitForExit()
+        Dim good As String = Folder("hs2", "a.txt", "1")
+        Dim HashErr() As String = {"エラーが発生しました処理を続行しますか？"}
+        Kotaeru(DialogResult.No)
+        Touroku(f, "K", "s", bad & vbCrLf & good)
+        UI(Sub()
+               Assert.Equal(HashErr, Kiita.ToArray)
+               Assert.Equal({"a.txt"}, Retu(f.DataGridView1, 1))
+           End Sub)
+        ' A 識別名 whose only file was skipped has no paths; the duplicate list still shows the others.
+        Kiita.Clear()
+        Kotaeru(DialogResult.No)
+        Touroku(f, "", "t", bad)
+        UI(Sub()
+               f.TabControl1.SelectedTab = f.TabPage3
+               f.ButtonJyufuku1.PerformClick()
+               Assert.Equal(HashErr, Kiita.ToArray)
+               Assert.Equal({"a.txt"}, Retu(f.DataGridView3, 2))
+           End Sub)
+        ' Answered Yes, the file is stored with no hashes; re-registering tries it again and goes on.
+        Kotaeru(DialogResult.Yes)
+        Touroku(f, "", "u", bad)
+        Kiita.Clear()
+        Kotaeru(DialogResult.No)
+        UI(Sub()
+               f.ComboBox2.SelectedIndex = 0
+               f.ButtonSyusei.PerformClick()
+               Assert.Equal(HashErr, Kiita.ToArray)
+               Assert.Equal({"a.txt", "mem.bin"}, Retu(f.DataGridView1, 1).OrderBy(Function(x) x).ToArray)
+           End Sub)
+    End Sub
+
+    <Fact>
     Sub SubfoldersAreRegisteredOnlyWhenAsked()
         Dim f As Form1 = Kidou()
         UI(Sub() f.CheckBox1.Checked = True)
@@ -99,7 +168,9 @@ Public Class Form1Tests
     <Fact>
     Sub ReRegisteringShowsAnAddedFileAndHashesOnlyNewOrChangedFiles()
         Dim f As Form1 = Kidou()
-        Touroku(f, "K", "s", Folder("rer", "a.txt", "1", "b.txt", "2"))
+        Dim fd As String = Folder("rer", "a.txt", "1", "b.txt", "2")
+        File.SetLastWriteTime("/tmp/cfkt/rer/a.txt", Now.AddDays(-1))
+        Touroku(f, "K", "s", fd)
         Dim T4Su As Integer = f.ClaDbSubs.RcSu("Select Count(*) From T4ファイル名", "T4ファイル名")
         File.WriteAllText("/tmp/cfkt/rer/c.txt", "3")
         File.SetLastWriteTime("/tmp/cfkt/rer/b.txt", Now.AddHours(1))
@@ -109,6 +180,11 @@ Public Class Form1Tests
                Assert.Equal({"a.txt", "b.txt", "c.txt"}, Retu(f.DataGridView1, 1).OrderBy(Function(x) x).ToArray)
                Assert.Equal(1, f.ComboBox2.Items.Count)
                Assert.Equal(T4Su + 2, f.ClaDbSubs.RcSu("Select Count(*) From T4ファイル名", "T4ファイル名"))
+               ' A stored file with no hashes gets them again and keeps its own time.
+               f.ClaDbSubs.DbCmmSQL("Update T4ファイル名 Set CRC32 = '', MD5 = '', SHA1 = ''")
+               f.ButtonSyusei.PerformClick()
+               Dim a As Integer = Array.IndexOf(Retu(f.DataGridView1, 1), "a.txt")
+               Assert.Equal({File.GetLastWriteTime("/tmp/cfkt/rer/a.txt").ToString("G"), "83dcefb7"}, {f.DataGridView1(5, a).Value, f.DataGridView1(6, a).Value})
            End Sub)
     End Sub
 
@@ -193,6 +269,9 @@ Public Class Form1Tests
            End Sub)
         ' Mono reads the arguments as a shell would, so the leading "\\" arrives as "\".
         Assert.Equal("/select,\tmp\cfkt\hir\a.txt", Explorer(n + 1).Last)
+        UI(Sub() Call New ClassDrvChk().Hiraku("a.txt", "Network", "\\tmp\cfkt\hir", "s"))
+        Assert.Equal("/select,\tmp\cfkt\hir\a.txt", Explorer(n + 2).Last)
+        Assert.Equal(n + 2, Explorer(n + 2).Length)
     End Sub
 
     <Fact>

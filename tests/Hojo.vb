@@ -150,6 +150,11 @@ Module Hojo
         GetType(DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(1, row)})
     End Sub
 
+    ''' <summary>A key as the control gets it: name is one of Control's On... methods for it.</summary>
+    Sub Kii(ByVal c As Control, ByVal name As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {e.GetType}, Nothing).Invoke(c, {e})
+    End Sub
+
     ''' <summary>The lines the tests' Explorer was asked to open, once it has written them.</summary>
     Function Explorer(ByVal n As Integer) As String()
         Dim log As String = Application.StartupPath & "/explorer.log"
