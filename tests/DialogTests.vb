@@ -77,9 +77,7 @@ Public Class DialogTests
         Tokini("Form一覧表", Sub(k As Form一覧表)
                               k.DataGridView1.Focus()
                               k.DataGridView1.CurrentCell = k.DataGridView1(3, 0)
-                              For Each key As Keys In {Keys.Down, Keys.Down, Keys.Up, Keys.Down}
-                                  Kii(k, "OnKeyDown", New KeyEventArgs(key))
-                              Next
+                              Osu(k, Keys.Down, Keys.Down, Keys.Up, Keys.Down)
                               Assert.Equal(2, k.DataGridView1.CurrentCell.RowIndex)
                               k.Close()
                           End Sub)

@@ -66,13 +66,9 @@ Public Class Form1Tests
         Tokini("Form表示順", Sub(h As Form表示順)
                                  h.DataGridView1.Focus()
                                  h.DataGridView1.CurrentCell = h.DataGridView1(2, 0)
-                                 For Each k As Keys In {Keys.Down, Keys.Down, Keys.Up, Keys.Up}
-                                     Kii(h, "OnKeyDown", New KeyEventArgs(k))
-                                 Next
+                                 Osu(h, Keys.Down, Keys.Down, Keys.Up, Keys.Up)
                                  Assert.Equal(0, h.DataGridView1.CurrentCell.RowIndex)
-                                 For Each k As Keys In {Keys.Down, Keys.Down}
-                                     Kii(h, "OnKeyDown", New KeyEventArgs(k))
-                                 Next
+                                 Osu(h, Keys.Down, Keys.Down)
                                  Assert.Equal(2, h.DataGridView1.CurrentCell.RowIndex)
                                  ' C goes up once; back in the grid and out again, it goes up once more.
                                  h.Button1.Focus()

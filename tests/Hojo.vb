@@ -155,6 +155,13 @@ Module Hojo
         GetType(Control).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {e.GetType}, Nothing).Invoke(c, {e})
     End Sub
 
+    ''' <summary>Keys pressed in turn, as a form with KeyPreview sees them first.</summary>
+    Sub Osu(ByVal f As Form, ByVal ParamArray k() As Keys)
+        For Each key As Keys In k
+            Kii(f, "OnKeyDown", New KeyEventArgs(key))
+        Next
+    End Sub
+
     ''' <summary>The lines the tests' Explorer was asked to open, once it has written them.</summary>
     Function Explorer(ByVal n As Integer) As String()
         Dim log As String = Application.StartupPath & "/explorer.log"
