@@ -355,21 +355,21 @@ strErr:
         ' that, so 12 duplicates show 10 lines plus "・".
         If MaxGf > 0 Then
             TxtBx.Lines = txtFd
-            Dim str As String
+            Dim strGf As String
             Dim siys As Integer
-            Dim str2 As String
+            Dim strTuzuki As String
             If MaxGf > 10 Then
                 siys = 10
-                str2 = "   ・" & vbCr
+                strTuzuki = "   ・" & vbCr
             Else
                 siys = MaxGf
-                str2 = vbCr
+                strTuzuki = vbCr
             End If
-            str = ""
+            strGf = ""
             For r = 0 To siys - 1
-                str = str & vbCr & stxt(r)
+                strGf = strGf & vbCr & stxt(r)
             Next r
-            Dim Result As DialogResult = MessageBox.Show(str & vbCr & str2 & "同じ" & strMSG & "が指定されていたので一方を削除しました。" & vbCr & "処理を続行しますか？", "[" & strQfile & "] " & strMSG & "の重複を削除", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
+            Dim Result As DialogResult = MessageBox.Show(strGf & vbCr & strTuzuki & "同じ" & strMSG & "が指定されていたので一方を削除しました。" & vbCr & "処理を続行しますか？", "[" & strQfile & "] " & strMSG & "の重複を削除", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
 
             If Result = DialogResult.No Then
                 ' On No, the original lines are restored from stxtv, the copy taken before
@@ -488,9 +488,9 @@ strErr:
     ''' Unlike SykiFlOpen, candidates need not exist. A path ending in "\" gives an empty FileName
     ''' and falls through to the next candidate.
     ''' </summary>
-    Public Sub SykiFlSave(ByVal openFileDialog1 As System.Windows.Forms.SaveFileDialog, ByVal strChi As String, ByVal BtnTX As String)
+    Public Sub SykiFlSave(ByVal saveFileDialog1 As System.Windows.Forms.SaveFileDialog, ByVal strChi As String, ByVal BtnTX As String)
         Dim wYbun5 As String
-        With openFileDialog1
+        With saveFileDialog1
 
             If Trim(strChi) <> "" Then
                 wYbun5 = strChi

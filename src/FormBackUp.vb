@@ -186,7 +186,7 @@ Public Class FormBackUp
         End If
 
         Dim strFOLDER As String
-        Dim intRET As DialogResult
+        Dim KAKUNIN As DialogResult
 
         strFOLDER = Me.TextBoxSYTU.Text
 
@@ -199,13 +199,13 @@ Public Class FormBackUp
 
         Else
             'フォルダが存在しない時の処理
-            intRET = MessageBox.Show(strFOLDER & "フォルダが存在しません。" & vbCr & vbCr & "フォルダを作成しますか？" _
+            KAKUNIN = MessageBox.Show(strFOLDER & "フォルダが存在しません。" & vbCr & vbCr & "フォルダを作成しますか？" _
                                           , "フォルダが存在しません。作成しますか？" _
                                           , MessageBoxButtons.YesNo _
                                           , MessageBoxIcon.Question _
                                           , MessageBoxDefaultButton.Button1)
 
-            If intRET = Windows.Forms.DialogResult.Yes Then
+            If KAKUNIN = Windows.Forms.DialogResult.Yes Then
 
                 System.IO.Directory.CreateDirectory(strFOLDER)
 

@@ -1828,7 +1828,7 @@ Syuryo:
 #End Region
 #Region "DGVset・・・"
     Private Sub DGVset()
-        Dim irtx As DataGridViewColumn
+        Dim col As DataGridViewColumn
 
         With DataGridView1
 
@@ -1858,10 +1858,10 @@ Syuryo:
 
         End With
 
-        For Each irtx In DataGridView1.Columns
+        For Each col In DataGridView1.Columns
             ' Sorting is turned off because row order is the output column order. Only the up and
             ' down buttons should change that order.
-            irtx.SortMode = DataGridViewColumnSortMode.NotSortable
+            col.SortMode = DataGridViewColumnSortMode.NotSortable
         Next
     End Sub
 #End Region

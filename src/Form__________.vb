@@ -164,7 +164,7 @@ Public Class Form抽出確認＿ファイル名
         '※'キーとDataGridView1の入力キーと連動
         If e.KeyChar = Microsoft.VisualBasic.ChrW(Keys.Enter) Then
             Dim yy, xx As Integer
-            Dim MsgBoxResult As System.Windows.Forms.DialogResult
+            Dim KAKUNIN As System.Windows.Forms.DialogResult
             Dim ctl As System.Windows.Forms.Control
             ctl = Me.ActiveControl
             'DataGridView1の時だけに反応する。
@@ -179,7 +179,7 @@ Public Class Form抽出確認＿ファイル名
                     ' down one row (but on the last row), so the current cell is put back on the row
                     ' Enter was pressed on.
                     DataGridView1.CurrentCell = DataGridView1(xx, yy)
-                    MsgBoxResult = MessageBox.Show("" _
+                    KAKUNIN = MessageBox.Show("" _
                                            & DataGridView1(0, yy).Value _
                                            & vbCr & vbCr _
                                            & " フォルダを開きますか？", _
@@ -187,7 +187,7 @@ Public Class Form抽出確認＿ファイル名
                                            MessageBoxButtons.YesNo, _
                                            MessageBoxIcon.Question, _
                                            MessageBoxDefaultButton.Button1)
-                    If MsgBoxResult = System.Windows.Forms.DialogResult.Yes Then
+                    If KAKUNIN = System.Windows.Forms.DialogResult.Yes Then
                         ' FdrOpen uses yy only for its range check; the row it opens is the
                         ' current cell, which was set to yy above.
                         FdrOpen(yy)
@@ -286,21 +286,21 @@ Public Class Form抽出確認＿ファイル名
         'ヘッダークリックしたカラムが対象列の場合（それ以外は処理しない）
         If e.ColumnIndex = taisyou Then
             '何順で並べるかその初期値
-            Dim direction__1 As ComponentModel.ListSortDirection = ComponentModel.ListSortDirection.Ascending
+            Dim direction As ComponentModel.ListSortDirection = ComponentModel.ListSortDirection.Ascending
 
             '既にソートされているカラムをクリックした場合
             If DataGridView1.SortedColumn IsNot Nothing AndAlso DataGridView1.SortedColumn.Equals(DataGridView1.Columns(CUREnt0)) Then
                 '既に昇順
                 If DataGridView1.SortOrder = SortOrder.Ascending Then
                     '逆順にする
-                    direction__1 = ComponentModel.ListSortDirection.Descending
+                    direction = ComponentModel.ListSortDirection.Descending
                 Else
-                    direction__1 = ComponentModel.ListSortDirection.Ascending
+                    direction = ComponentModel.ListSortDirection.Ascending
                 End If
             End If
 
             '５番目の列によるソート
-            DataGridView1.Sort(DataGridView1.Columns(CUREnt0), direction__1)
+            DataGridView1.Sort(DataGridView1.Columns(CUREnt0), direction)
 
             ' ソート実行後のSortOrderで、ソート方向を見る
             If DataGridView1.SortOrder = SortOrder.Ascending Then
