@@ -58,44 +58,44 @@ Public Class ClassSHA1MD5CRC32 : Implements IDisposable
                 Using fs As New FileStream( _
                     fileName, FileMode.Open, FileAccess.Read)
 
-                '計算する
-                md5 = New MD5CryptoServiceProvider
-                ' ComputeHash reads the stream to its end, so the stream is rewound before each
-                ' later hash.
-                md5val = md5.ComputeHash(fs)
-                'リソースを解放する
-                md5.Clear()
-                ' For example, an MD5 gives 32 hex characters and a SHA-1 gives 40.
-                strMD5 = System.BitConverter.ToString(md5val).ToLower.Replace("-", "")
-                ' Lets the form repaint between hashes of a large file.
-                System.Windows.Forms.Application.DoEvents()
+                    '計算する
+                    md5 = New MD5CryptoServiceProvider
+                    ' ComputeHash reads the stream to its end, so the stream is rewound before each
+                    ' later hash.
+                    md5val = md5.ComputeHash(fs)
+                    'リソースを解放する
+                    md5.Clear()
+                    ' For example, an MD5 gives 32 hex characters and a SHA-1 gives 40.
+                    strMD5 = System.BitConverter.ToString(md5val).ToLower.Replace("-", "")
+                    ' Lets the form repaint between hashes of a large file.
+                    System.Windows.Forms.Application.DoEvents()
 
-                'FileStreamの位置をもとに戻す
-                fs.Position = 0
+                    'FileStreamの位置をもとに戻す
+                    fs.Position = 0
 
-                '計算する
-                sha1 = New SHA1CryptoServiceProvider
-                sh1val = sha1.ComputeHash(fs)
-                'リソースを解放する
-                sha1.Clear()
-                strSH1 = System.BitConverter.ToString(sh1val).ToLower.Replace("-", "")
-                System.Windows.Forms.Application.DoEvents()
+                    '計算する
+                    sha1 = New SHA1CryptoServiceProvider
+                    sh1val = sha1.ComputeHash(fs)
+                    'リソースを解放する
+                    sha1.Clear()
+                    strSH1 = System.BitConverter.ToString(sh1val).ToLower.Replace("-", "")
+                    System.Windows.Forms.Application.DoEvents()
 
 
-                'FileStreamの位置をもとに戻す
-                fs.Position = 0
-                'CRC-32ハッシュ値を計算する
-                Dim crc As New ClassCRC32
-                'バイトごとに16進数文字列にする
-                Dim s As String = String.Empty
-                For Each n As Byte In crc.ComputeHash(fs)
-                    s += n.ToString("x2").ToLower()
-                Next
+                    'FileStreamの位置をもとに戻す
+                    fs.Position = 0
+                    'CRC-32ハッシュ値を計算する
+                    Dim crc As New ClassCRC32
+                    'バイトごとに16進数文字列にする
+                    Dim s As String = String.Empty
+                    For Each n As Byte In crc.ComputeHash(fs)
+                        s += n.ToString("x2").ToLower()
+                    Next
 
-                '挿入するレコードのデータを設定
-                strCRC32 = s
-                System.Windows.Forms.Application.DoEvents()
-                fs.Close()
+                    '挿入するレコードのデータを設定
+                    strCRC32 = s
+                    System.Windows.Forms.Application.DoEvents()
+                    fs.Close()
                 End Using
             Catch exs As Exception
                 R = MessageBox.Show(fileName & vbCr & " ファイルのハッシュ値 計算時にエラーが発生しました。" & vbCr & _

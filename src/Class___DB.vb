@@ -161,8 +161,7 @@ Public Class Class共通＿DB
                         KanriMei(i) = obj.ToString
                     End If
                     j = DB1DataReader.GetInt32(2)
-                    Dim tmpCntf As String = String.Format("{0:00000}", j)
-                    KanriJyun(i) = tmpCntf
+                    KanriJyun(i) = String.Format("{0:00000}", j)
                     '   ｺﾝﾎﾞﾎﾞｯｸｽ表示項目
                     ComboBox1.Items.Add(KanriCD(i) & " " & KanriJyun(i) & " " & KanriMei(i))
                     i = i + 1
@@ -292,7 +291,7 @@ Public Class Class共通＿DB
         Dim DB1Connection As OleDbConnection
         Dim ret As Boolean = True
         '　更新項目の設定　
-        Dim wkiJyun, top_wki, top_wkID, wkFC As String
+        Dim top_wkID, wkFC As String
 
         Dim CmmLine As String
         Dim Tx As OleDbTransaction    'トランザクションオブジェクト
@@ -364,10 +363,9 @@ Public Class Class共通＿DB
         Dim DB1DataReader As OleDbDataReader
         Dim ret As Boolean = True
         Dim i As Integer, j As Integer, tmpI As Integer    'レコード数
-        Dim wkiJyun, top_wkID, wkFC As String
+        Dim wkiJyun As String
         Dim wkt, wkTe As String
-        Dim wki, wkb As Integer
-        Dim wkd, wkc As Boolean
+        Dim wkc As Boolean
         ' 抽出するテーブル名
         Dim MstNm As String = "T1識別名"
         Dim LineNn As String
@@ -700,10 +698,8 @@ Public Class Class共通＿DB
                           ByRef IDNo As Integer, ByRef cn As OleDb.OleDbConnection) As Boolean
         Dim DB1Command As OleDbCommand
         Dim DB1DataReader As OleDbDataReader
-        Dim cmmLine As String     'SQL文字列
         Dim wkStr As String       ' 関連処理用
         Dim wkSQL As String
-        Dim wki As Long           '　ファイルサイズ用
         Dim ret As Boolean = False     '   エラー時のフラグ
         ' IDNo still 0 afterwards means no match. In that case the checksum arguments keep the
         ' values the caller passed in.
@@ -763,8 +759,6 @@ Public Class Class共通＿DB
                           ByRef IDNo As Integer) As Boolean
         Dim ret As Boolean = False     '   エラー時のフラグ
         Dim Result As Boolean          ' DB関連処理戻り値
-        Dim RcSu As String       '識別IDの 最大レコード数
-        Dim CmmLine, CmmLine2 As String    'SQL文字列
         Dim wkStr As String       ' 関連処理用
         '
         Dim wkSQL1 As String
@@ -819,11 +813,11 @@ Public Class Class共通＿DB
         Dim Tx As OleDbTransaction      'トランザクションオブジェクト
         '　表示項目の設定で使用
         Dim i As Integer, j, k As Integer
-        Dim FdNo As Integer, ImpNo As Integer
+        Dim ImpNo As Integer
         Dim FlNm() As String
         Dim FdID() As Integer　'フォルダidの戻り
-        Dim fld_txt, FcIDk, VolSum As String
-        Dim NwFd, NwFf, BfrNw, FdNm As String '変更
+        Dim VolSum As String
+        Dim NwFd, NwFf As String '変更
         Dim FcID As Integer
         Dim CmmLine As String    'SQL文字列
         Dim wkSQL As String      '　SQL文
@@ -1172,7 +1166,7 @@ ExitRtn:
         Dim ret As Boolean = True
         Dim i As Integer
         Dim CmmLine As String
-        Dim wkd, wke, wkeTe As String
+        Dim wkd, wke As String
 
         ListBox2.Items.Clear()
         Try
@@ -1366,8 +1360,6 @@ ExitRtn:
         Dim i As Integer, fg As Integer  'レコード数
         Dim cmmLine As String
         Dim wkd As String
-        Dim wkb As Boolean
-        Dim wkc As Long
         Dim wkSIZ As Decimal
         Dim wkDATE As Date
         Dim DtRow As DataRow   'データーテーブルの行
@@ -1518,9 +1510,7 @@ ExitRtn:
         Dim i As Integer, fg As Integer  'レコード数
         Dim cmmLine, wktSQL As String
         Dim wkd, wkd2, wkSQL As String     '
-        Dim wkd3 As String
         Dim wkb As Boolean
-        Dim wkc As Long
         Dim wkSIZ As Decimal
         Dim wkDATE As Date
         Dim DtRow As DataRow   'データーテーブルの行

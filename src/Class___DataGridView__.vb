@@ -120,8 +120,6 @@ Public Class Class共通＿DataGridView関連
     Private Sub SlaveDataGridView_CellContextMenuStripNeeded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellContextMenuStripNeededEventArgs) Handles SlaveDataGridView.CellContextMenuStripNeeded
 
 
-        Dim dgv As DataGridView = DirectCast(sender, DataGridView)
-
         If e.RowIndex > -1 And e.ColumnIndex > -1 Then
             SlaveDataGridView.ClearSelection()
             ' CellSelect lets only the right-clicked cell show as selected while the menu is open.
@@ -195,7 +193,7 @@ Public Class Class共通＿DataGridView関連
             Dim vIndex() As Integer
             vIndex = Nothing
             Dim vKs As Integer = 0   'マッチ数のカウント
-            Dim i As Integer, vIndex2 As Integer, C As Integer, j As Integer
+            Dim i As Integer, vIndex2 As Integer, j As Integer
             Dim strTgt As String
             For i = 0 To SlaveDataGridView.Rows.Count - 1
 

@@ -42,7 +42,6 @@ Public Class Classファイル名の抽出
         Dim Spt As String
         Dim SloopF As String
         Dim FrTxt As New ArrayList
-        Dim FoldName As String
         Dim FlNm As String
         Dim Spf As String
         Dim fltemp(-1) As String
@@ -138,7 +137,6 @@ Public Class Classファイル名の抽出
             GoTo ErrFin
         End Try
         '/////////////////////////////
-        Dim FlXcd As Integer
         ' Finding no files at all still ends as a normal completion returning False with nothing
         ' appended. Only the case where every file is filtered out returns True.
         If fltemp2.Count = 0 Then
@@ -275,7 +273,6 @@ ErrFin:
     ''' result is 0 both for a match at the first entry and for no match at all.
     ''' </summary>
     Public Function FdaCyoufuku(ByVal Ztxt2Fd As ArrayList, ByVal strS As String) As Integer
-        Dim Strtxtｘx As String
         Dim IX As Integer = 0
         Dim ITxt2 As Integer = 0
         Dim Strstr As String = ""
@@ -316,7 +313,6 @@ ErrFin:
         Dim Lastmodify As DateTime
         Dim fnamea As String
         Dim Ppth As String
-        Dim Sp1 As String
         Dim Spf As String
         Dim U As DialogResult
         Dim DR As DataRow
@@ -419,17 +415,12 @@ ErrFin:
         DtTblFolder = DtTbl
         '///////////////////////////////////
         'DataTable作成
-        Dim BolSnSerNO As Boolean
         Dim Lastmodify As DateTime
         Dim IX As Integer
         Dim I9 As Integer
         Dim IY As Integer
         Dim Spta As Long
-        Dim Spta2 As String
-        Dim fnamea As String
         Dim Ppth As String
-        Dim Ppth2 As String
-        Dim Sp1 As String
         Dim Spf As String
         Dim U As DialogResult
         Dim DR As DataRow
@@ -650,7 +641,6 @@ ErrFin:
         Dim dirInfo As System.IO.DirectoryInfo
         Dim StrMsgbo As String
         Dim StrMsgns As String
-        Dim DfFild As String
         Dim istr As Integer
         Dim T As DialogResult
         Dim TemplateFolder As String

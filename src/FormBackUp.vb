@@ -448,7 +448,6 @@ Public Class FormBackUp
         'バックアップの「出力先」の「参照」ボタン
         'フォルダ選択が必要な時の処理
 
-        Dim strBANK As String = ""
         'ダイアログボックスのインスタンスを生成
         Dim STRFLD As String
         Dim fbd As New FolderBrowserDialog()

@@ -290,8 +290,7 @@ Public Class Form表示順
     
     Private Sub DataGridView1_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellClick
         ' クリックされたセルの行インデックスを取得し、行選色付け処理関数で行に色を付ける
-        Dim iy As Integer = DataGridView1.CurrentCell.RowIndex
-        DataGridView1RC = iy
+        DataGridView1RC = DataGridView1.CurrentCell.RowIndex
         MizuIrotuke(DataGridView1RC)
     End Sub
     Private Sub DataGridView1_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView1.Enter

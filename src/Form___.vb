@@ -547,9 +547,7 @@ Public Class Form一覧表
     '----------------------------- DataGridView     CellClick  -----------------------------------------------------------
 
     Private Sub DataGridView1_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellClick
-        Dim RC As Integer
-        RC = DataGridView1.CurrentCell.RowIndex
-        DataGridView1RC = RC
+        DataGridView1RC = DataGridView1.CurrentCell.RowIndex
         MizuIrotuke(DataGridView1RC)
     End Sub
 #Region "'初期化' PreviewKeyDown..."
@@ -1483,7 +1481,6 @@ Syuryo:
 
         Dim st As Boolean
         Dim im As Integer
-        Dim strVal As String
 
         '-------------------------------------------------------------------
         '  【 XML ヘッダー項目 】
@@ -1501,8 +1498,7 @@ Syuryo:
                             ' Every other item is written as a string.
                             .Columns.Add(DataGridView1(3, r).Value.ToString, System.Type.GetType("System.Int32"))
                         Case Else
-                            strVal = DataGridView1(3, r).Value.ToString
-                            .Columns.Add(strVal, System.Type.GetType("System.String"))
+                            .Columns.Add(DataGridView1(3, r).Value.ToString, System.Type.GetType("System.String"))
                     End Select
                 End If
             End With
@@ -1527,8 +1523,7 @@ Syuryo:
                         Case Else
                             ' Retu advances only for checked rows, so it matches the order in
                             ' which columns were added above.
-                            strVal = Form1.DataGridView1(im, row).Value.ToString
-                            dr(Retu) = strVal
+                            dr(Retu) = Form1.DataGridView1(im, row).Value.ToString
                             Retu = Retu + 1
                     End Select
                 End If
@@ -1574,7 +1569,7 @@ Syuryo:
     ''' </summary>
     Private Function STyomikomi(ByVal csvFileName As String) As Boolean
 
-        Dim i, ii As Integer
+        Dim i As Integer
         Dim rc As Boolean = False
         Dim stArray As ArrayList
         Dim dr As DataRow

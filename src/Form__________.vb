@@ -15,9 +15,6 @@ Public Class Form抽出確認＿ファイル名
     Private obj雑用 As New Class共通＿雑用
 
     Private sortSW As Boolean = False
-    Private CyudanSW As Boolean
-
-    Private strKabMsg As String
 
     Private ReturnValue As Boolean
 
@@ -26,7 +23,6 @@ Public Class Form抽出確認＿ファイル名
     Private fname3() As String
     Private Pasfnm3() As String
 
-    Private MOTOline0() As String = {""}
     Private DataGridView1RC As Integer
     ''' <summary>
     ''' The row Enter was pressed on, kept before the grid moves down on it.
@@ -80,7 +76,6 @@ Public Class Form抽出確認＿ファイル名
 
         Cursor = Cursors.WaitCursor
 
-        ' This local hides the CyudanSW field, so the field is never set here.
         Dim CyudanSW As Boolean
         Dim MySyutokuAryLis As New ArrayList
         'fnamとPasfnmが出来る。
@@ -138,7 +133,6 @@ Public Class Form抽出確認＿ファイル名
                 Pasfnm.Length = 0
                 fname.Length = 0
                 fname3 = Nothing
-                Pasfnm3 = Nothing
                 Pasfnm3 = Nothing
 
                 Dim cIchi1 As Integer = 0
